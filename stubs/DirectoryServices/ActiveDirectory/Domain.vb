@@ -1,0 +1,16 @@
+' Stand-in for Active Directory: the current domain is the root entry of the LDIF directory.
+Namespace System.DirectoryServices.ActiveDirectory
+
+    Public Class Domain
+
+        Public Shared Function GetCurrentDomain() As Domain
+            Return New Domain()
+        End Function
+
+        Public Function GetDirectoryEntry() As DirectoryEntry
+            Return New DirectoryEntry()
+        End Function
+
+    End Class
+
+End Namespace
