@@ -101,7 +101,7 @@ Public Class EditGroupForm
             ' only shown if the form still exists.
             If Me.IsDisposed = False Then
                 MessageBox.Show(ErrorMessage & vbNewLine & vbNewLine & _
-                                "If this problem persists, run the application with the /debug argument and then check the following log file: " & Log.AppDataPath & "\GroupManagerDebug.log", _
+                                "If this problem persists, run the application with the /debug argument and then check the following log file: " & Log.AppDataPath & "\GroupManagerFreeDebug.txt", _
                                 "Error Encountered", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
         End If
