@@ -188,7 +188,7 @@ Friend Class ManagedGroupMember
                     Throw New ApplicationException("At least one object type (Users, Contacts, or Groups) must be selected before attempting to add members to a group. Please correct these settings in the Tools -> Options window")
                 End If
 
-                adSearcher.Filter = "(&" & globalFilter & "(" & objectClassFilter & "))"
+                adSearcher.Filter = "(&" & globalFilter & objectClassFilter & ")"
 
 
                 Log.WriteDebugEntry("Starting search with LDAP filter: " & adSearcher.Filter)
