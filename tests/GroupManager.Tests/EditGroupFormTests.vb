@@ -1,0 +1,44 @@
+Imports System.IO
+
+Public Class EditGroupFormTests
+    Inherits DirectoryTest
+
+    Private Function ShowGroup(Name As String) As EditGroupForm
+        Dim Form As New EditGroupForm With {.Group = GetManagedGroup(Name)}
+        Form.Show()
+        Pump(Function() Form.StatusLbl.Text = "Member enumeration complete")
+        Return Form
+    End Function
+
+    <Fact>
+    Public Sub Load_ListsTheGroupsMembersWithTheirCount()
+        Using Form As EditGroupForm = ShowGroup("Alpha Group")
+            Assert.Equal("Alpha Group", Form.GroupNameLbl.Text)
+            Assert.Equal("(5 members found)", Form.MemberCountLbl.Text)
+            Assert.Equal("Showing:  Users, Contacts, Groups", Form.ShowingLbl.Text)
+            Assert.Equal("Alan Archer", Form.MembersDGV.Rows(0).Cells("NameCol").Value)
+            Assert.Equal("Yes", Form.MembersDGV.Rows(0).Cells("DisabledCol").Value)
+            Assert.True(Form.RemoveBtn.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportBtn_WritesTheMemberListAsCsv()
+        Dim Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(Folder)
+        Dim OldFolder As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Folder
+        Try
+            Using Form As EditGroupForm = ShowGroup("Beta Group"),
+                  Answers As Timer = AnswerDialogs(Form, "Save", "OK")
+                Form.ExportBtn.PerformClick()
+            End Using
+            Assert.Equal({"""Name"",""Display Name"",""Disabled"",""Description"",", """Alice Adams"",""Alice Adams"",""No"","" """},
+                         File.ReadAllLines(Directory.GetFiles(Folder).Single()))
+        Finally
+            Environment.CurrentDirectory = OldFolder
+            Directory.Delete(Folder, True)
+        End Try
+    End Sub
+
+End Class
