@@ -23,6 +23,23 @@ Public Class EditGroupFormTests
     End Sub
 
     <Fact>
+    Public Sub RemoveBtn_RefusesPrimaryGroupRowsAndRemovesTheRestOnceConfirmed()
+        Using Form As EditGroupForm = ShowGroup("Alpha Group"),
+              Answers As Timer = AnswerDialogs(Form, "OK", "Yes", "Close")
+            For Each Row As DataGridViewRow In Form.MembersDGV.Rows
+                Row.Selected = {"Alice Adams", "Pat Primary"}.Contains(Row.Cells("NameCol").Value)
+            Next
+            Form.RemoveBtn.PerformClick()
+            Pump(Function() Form.StatusLbl.Text = "Member enumeration complete")
+
+            Assert.Equal("(4 members found)", Form.MemberCountLbl.Text)
+            Dim Names As List(Of Object) = Form.MembersDGV.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("NameCol").Value).ToList()
+            Assert.DoesNotContain("Alice Adams", Names)
+            Assert.Contains("Pat Primary", Names)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ExportBtn_WritesTheMemberListAsCsv()
         Dim Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(Folder)
