@@ -4,7 +4,6 @@ Namespace System.DirectoryServices
 
     <Flags()>
     Public Enum AuthenticationTypes
-        None = 0
         Secure = 1
     End Enum
 

@@ -152,7 +152,7 @@ Namespace System.DirectoryServices
         End Function
 
         ''' <summary>
-        ''' Turns an RFC 4515 filter into a test of one entry: &amp;, |, !, equality, presence and
+        ''' Turns an RFC 4515 filter into a test of one entry: &amp;, |, equality, presence and
         ''' substrings, with \XX escapes. Names and string values compare case-insensitively;
         ''' objectSid compares as bytes.
         ''' </summary>
@@ -184,10 +184,6 @@ Namespace System.DirectoryServices
                     Else
                         Test = Function(e) Terms.Any(Function(t) t(e))
                     End If
-                Case "!"c
-                    Position += 1
-                    Dim Inner As Func(Of DirectoryObject, Boolean) = ParseTerm(Filter, Position)
-                    Test = Function(e) Not Inner(e)
                 Case Else
                     Dim Close As Integer = Filter.IndexOf(")"c, Position)
                     Test = ParseItem(Filter.Substring(Position, Close - Position))
