@@ -124,18 +124,18 @@ Public Class MainForm
             Exit Sub
         End If
 
-        EditGroup(DirectCast(GroupsListView.SelectedItems(0).Tag, ManagedGroup))
+        EditSelectedGroup()
     End Sub
 
     Private Sub GroupsListView_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles GroupsListView.DoubleClick
         If GroupsListView.SelectedItems.Count > 0 Then
-            EditGroup(DirectCast(GroupsListView.SelectedItems(0).Tag, ManagedGroup))
+            EditSelectedGroup()
         End If
     End Sub
 
-    Private Sub EditGroup(ByVal Group As ManagedGroup)
+    Private Sub EditSelectedGroup()
         Using NewForm As New EditGroupForm()
-            NewForm.Group = Group
+            NewForm.Group = DirectCast(GroupsListView.SelectedItems(0).Tag, ManagedGroup)
             NewForm.ShowDialog()
         End Using
     End Sub

@@ -34,8 +34,7 @@ Namespace System.DirectoryServices
 
         Public ReadOnly Property Path As String
             Get
-                If _Dn Is Nothing Then Return "LDAP://" & Bind().Dn.Replace("/", "\/")
-                Return "LDAP://" & _Dn.Replace("/", "\/")
+                Return "LDAP://" & If(_Dn, Bind().Dn).Replace("/", "\/")
             End Get
         End Property
 
