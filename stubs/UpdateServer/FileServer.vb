@@ -30,7 +30,9 @@ Public Class FileServer
             Dim Client As TcpClient
             Try
                 Client = _Listener.AcceptTcpClient()
-            Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException
+            Catch ex As Exception When TypeOf ex Is SocketException OrElse TypeOf ex Is ObjectDisposedException OrElse TypeOf ex Is InvalidOperationException
+                ' Stop ends a waiting Accept with a SocketException, and one not yet called with
+                ' an InvalidOperationException.
                 Exit Do
             End Try
             Try
