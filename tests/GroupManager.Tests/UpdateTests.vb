@@ -9,19 +9,36 @@ Imports System.Net.Sockets
 Public Class UpdateTests
     Implements IDisposable
 
+    ''' <summary>The update check's host: Mono keeps a connection point for each host and proxy.</summary>
+    Private Shared ReadOnly UpdateHost As New Uri("http://downloads.example/")
+
     Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly Server As UpdateServer.FileServer
+    Private ReadOnly Serving As Threading.Thread
+    Private ReadOnly IdleTime As Integer = ServicePointManager.MaxServicePointIdleTime
+    ''' <summary>For each connection point the checks used, whether Mono has let it go.</summary>
+    Private ReadOnly Released As New List(Of Func(Of Boolean))
 
     Public Sub New()
+        ' A connection point keeps timers until it has been idle this long; a short time lets
+        ' Dispose wait for them, which an application domain must not be unloaded with.
+        ServicePointManager.MaxServicePointIdleTime = 10
         Directory.CreateDirectory(Path.Combine(Folder, "Software", "GroupMan"))
         Server = New UpdateServer.FileServer(Folder, 0)
-        Dim Serving As New Threading.Thread(AddressOf Server.Run) With {.IsBackground = True}
+        Serving = New Threading.Thread(AddressOf Server.Run) With {.IsBackground = True}
         Serving.Start()
+    End Sub
+
+    Private Sub UseProxy(Port As Integer)
+        Dim Proxy As New WebProxy("http://127.0.0.1:" & Port)
+        WebRequest.DefaultWebProxy = Proxy
+        Dim Point As ServicePoint = ServicePointManager.FindServicePoint(UpdateHost, Proxy)
+        Released.Add(Function() ServicePointManager.FindServicePoint(UpdateHost, Proxy) IsNot Point)
     End Sub
 
     Private Sub Serve(Version As Version)
         File.WriteAllText(Path.Combine(Folder, "Software", "GroupMan", "LatestVersionFree.txt"), Version.ToString() & vbCrLf)
-        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & Server.Port)
+        UseProxy(Server.Port)
     End Sub
 
     <Fact>
@@ -38,7 +55,7 @@ Public Class UpdateTests
     Public Sub IsUpdateAvailable_WhenNothingAnswers_IsFalseSilentlyAndFailsOtherwise()
         Dim Closed As New TcpListener(IPAddress.Loopback, 0)
         Closed.Start()
-        WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & CType(Closed.LocalEndpoint, IPEndPoint).Port)
+        UseProxy(CType(Closed.LocalEndpoint, IPEndPoint).Port)
         Closed.Stop()
 
         Assert.False(Core.IsUpdateAvailable(True))
@@ -47,6 +64,9 @@ Public Class UpdateTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Server.Stop()
+        Serving.Join()
+        DirectoryTest.Pump(Function() Released.All(Function(IsReleased) IsReleased()))
+        ServicePointManager.MaxServicePointIdleTime = IdleTime
         Directory.Delete(Folder, True)
     End Sub
 
