@@ -23,6 +23,7 @@ Public Class ProgramTests
                      Return Text.Contains(Outcome)
                  End Function)
             Program.Kill()
+            Program.WaitForExit()
         End Using
         Directory.Delete(Home, True)
         Return Text
