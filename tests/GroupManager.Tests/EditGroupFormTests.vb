@@ -5,6 +5,9 @@ Public Class EditGroupFormTests
 
     Private Function ShowGroup(Name As String) As EditGroupForm
         Dim Form As New EditGroupForm With {.Group = GetManagedGroup(Name)}
+        ' Mono makes a window its thread's only after its Load, where this form starts listing the
+        ' members; a window made first has its worker's calls go through Invoke.
+        Assert.NotEqual(IntPtr.Zero, Form.Handle)
         Form.Show()
         Pump(Function() Form.StatusLbl.Text = "Member enumeration complete")
         Return Form
@@ -26,6 +29,11 @@ Public Class EditGroupFormTests
     Public Sub RemoveBtn_RefusesPrimaryGroupRowsAndRemovesTheRestOnceConfirmed()
         Using Form As EditGroupForm = ShowGroup("Alpha Group"),
               Answers As Timer = AnswerDialogs(Form, "OK", "Yes", "Close")
+            ' RemoveMembersForm starts removing in its Load too: the removal's first message waits
+            ' until a tick of the message loop sees that window up.
+            Dim RemovalShown As Boolean = False
+            AddHandler Answers.Tick, Sub() RemovalShown = RemovalShown OrElse Application.OpenForms.OfType(Of RemoveMembersForm)().Any()
+            AddHandler Form.Group.RemoveMembersProgressUpdated, Sub(Message, Severity) Threading.SpinWait.SpinUntil(Function() RemovalShown)
             For Each Row As DataGridViewRow In Form.MembersDGV.Rows
                 Row.Selected = {"Alice Adams", "Pat Primary"}.Contains(Row.Cells("NameCol").Value)
             Next
