@@ -16,11 +16,15 @@ Public Class EditGroupFormTests
     <Fact>
     Public Sub Load_ListsTheGroupsMembersWithTheirCount()
         Using Form As EditGroupForm = ShowGroup("Alpha Group")
+            Dim Column As Func(Of String, IEnumerable(Of Object)) = Function(Name) Form.MembersDGV.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(Name).Value).ToList()
+
             Assert.Equal("Alpha Group", Form.GroupNameLbl.Text)
             Assert.Equal("(5 members found)", Form.MemberCountLbl.Text)
             Assert.Equal("Showing:  Users, Contacts, Groups", Form.ShowingLbl.Text)
-            Assert.Equal("Alan Archer", Form.MembersDGV.Rows(0).Cells("NameCol").Value)
-            Assert.Equal("Yes", Form.MembersDGV.Rows(0).Cells("DisabledCol").Value)
+            ' Users, a contact, a group and a user whose primary group this is, sorted by name.
+            Assert.Equal({"Alan Archer", "Alice Adams", "Carl Contact", "Nested Group", "Pat Primary"}, Column("NameCol"))
+            Assert.Equal({"Yes", "No", "N/A", "N/A", "No"}, Column("DisabledCol"))
+            Assert.Equal({False, False, False, False, True}, Column("IsPrimaryGroupCol"))
             Assert.True(Form.RemoveBtn.Enabled)
         End Using
     End Sub

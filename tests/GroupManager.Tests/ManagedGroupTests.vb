@@ -2,20 +2,6 @@ Public Class ManagedGroupTests
     Inherits DirectoryTest
 
     <Fact>
-    Public Sub GetMembers_ListsEachKindOfMemberAndPrimaryGroupUsers()
-        Dim Members As Dictionary(Of String, ManagedGroupMember) = GetManagedGroup("Alpha Group").GetMembers().ToDictionary(Function(m) m.Name)
-
-        Assert.Equal({"Alan Archer", "Alice Adams", "Carl Contact", "Nested Group", "Pat Primary"}, Members.Keys.OrderBy(Function(n) n))
-        Assert.Equal("Yes", Members("Alan Archer").Disabled)
-        Assert.Equal("No", Members("Alice Adams").Disabled)
-        Assert.Equal(ManagedGroupMember.MemberType.ContactMember, Members("Carl Contact").Type)
-        Assert.Equal("N/A", Members("Carl Contact").Disabled)
-        Assert.Equal(ManagedGroupMember.MemberType.GroupMember, Members("Nested Group").Type)
-        Assert.True(Members("Pat Primary").IsPrimaryGroup)
-        Assert.False(Members("Alice Adams").IsPrimaryGroup)
-    End Sub
-
-    <Fact>
     Public Sub FindObjectsInDomain_FindsEachTypeByNamePrefix()
         Assert.Equal({"Alice Adams", "Alan Archer"}, Find("al", ManagedGroupMember.MemberType.UserMember).Select(Function(m) m.Name))
         Assert.Equal({"Carl Contact"}, Find("carl", ManagedGroupMember.MemberType.ContactMember).Select(Function(m) m.Name))

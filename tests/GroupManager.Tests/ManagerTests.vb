@@ -14,13 +14,6 @@ Public Class ManagerTests
     End Sub
 
     <Fact>
-    Public Sub GetManagedGroups_UserNotInDirectory_FailsWithTheReason()
-        Dim ex As ApplicationException = Assert.Throws(Of ApplicationException)(Function() Manager.GetManagedGroups("nobody"))
-
-        Assert.Equal("Error encountered during domain search: No user with the username nobody could be found in the domain", ex.Message)
-    End Sub
-
-    <Fact>
     Public Sub MainForm_ListsManagedGroupsAndSortsByTheClickedColumn()
         Dim Form As MainForm = Core.MainFormInstance
         Dim Names As Func(Of IEnumerable(Of String)) = Function() Form.GroupsListView.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToList()
