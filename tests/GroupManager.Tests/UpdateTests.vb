@@ -29,11 +29,20 @@ Public Class UpdateTests
         Serving.Start()
     End Sub
 
+    ''' <summary>
+    ''' Points the update check at a proxy on Port, on a new connection point: one still winding
+    ''' down from an earlier check would cancel the request.
+    ''' </summary>
     Private Sub UseProxy(Port As Integer)
+        WaitUntilReleased()
         Dim Proxy As New WebProxy("http://127.0.0.1:" & Port)
         WebRequest.DefaultWebProxy = Proxy
         Dim Point As ServicePoint = ServicePointManager.FindServicePoint(UpdateHost, Proxy)
         Released.Add(Function() ServicePointManager.FindServicePoint(UpdateHost, Proxy) IsNot Point)
+    End Sub
+
+    Private Sub WaitUntilReleased()
+        DirectoryTest.Pump(Function() Released.All(Function(IsReleased) IsReleased()))
     End Sub
 
     Private Sub Serve(Version As Version)
@@ -55,17 +64,19 @@ Public Class UpdateTests
     Public Sub IsUpdateAvailable_WhenNothingAnswers_IsFalseSilentlyAndFailsOtherwise()
         Dim Closed As New TcpListener(IPAddress.Loopback, 0)
         Closed.Start()
-        UseProxy(CType(Closed.LocalEndpoint, IPEndPoint).Port)
+        Dim Port As Integer = CType(Closed.LocalEndpoint, IPEndPoint).Port
         Closed.Stop()
 
+        UseProxy(Port)
         Assert.False(Core.IsUpdateAvailable(True))
+        UseProxy(Port)
         Assert.ThrowsAny(Of WebException)(Function() Core.IsUpdateAvailable(False))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Server.Stop()
         Serving.Join()
-        DirectoryTest.Pump(Function() Released.All(Function(IsReleased) IsReleased()))
+        WaitUntilReleased()
         ServicePointManager.MaxServicePointIdleTime = IdleTime
         Directory.Delete(Folder, True)
     End Sub
