@@ -75,7 +75,8 @@ Public Class AddMemberForm
 #Region " Searching Code "
 
     ''' <summary>
-    ''' On failure only the error is shown and DialogResult is not set, so the dialog stays open.
+    ''' On failure the error is shown and DialogResult is not set, so the dialog stays open with its
+    ''' controls enabled again, ready for a retry.
     ''' </summary>
     Private Sub StartAddToGroup(ByVal NewMembers As Object)
         Try
@@ -84,6 +85,7 @@ Public Class AddMemberForm
             AddToGroupFinished(successCount)
         Catch ex As Exception
             ShowErrorMessage(ex.Message)
+            FindObjectsFinished(Nothing)
         End Try
     End Sub
 
@@ -122,7 +124,8 @@ Public Class AddMemberForm
         End Try
     End Sub
 
-    ' Call this function from the separate thread when the searching for objects in the domain is complete
+    ' Call this function from the separate thread when the searching for objects in the domain is complete,
+    ' or with Nothing when adding them failed
     Private Sub FindObjectsFinished(ByVal Results As List(Of ManagedGroupMember))
         ' Invoke is synchronous, so the search thread waits here until this handling ends,
         ' including any modal chooser dialog.
@@ -135,8 +138,8 @@ Public Class AddMemberForm
                 ' Does not apply if the creating window is already closed
                 Try
                     Me.EnableForm() ' Enable the form
-                    ' Nothing means the search threw. An empty list means the search ran but found
-                    ' no match.
+                    ' Nothing means the search or the adding threw. An empty list means the search
+                    ' ran but found no match.
                     If Results Is Nothing Then
                         Me.StatusLbl.Text = "Error encountered"
                     Else

@@ -23,4 +23,27 @@ Public Class AddMemberFormTests
         Assert.Equal({"Alice Adams", "Zed Outsider"}, GetManagedGroup("Beta Group").GetMembers().Select(Function(m) m.Name).OrderBy(Function(n) n))
     End Sub
 
+    <Fact>
+    Public Sub Ok_LeavesTheFormReadyForARetryWhenAddingThrows()
+        Dim OldPath As String = Log.AppDataPath
+        Using Form As New AddMemberForm With {.Group = GetManagedGroup("Beta Group")},
+              Answers As Timer = AnswerDialogs(Form, "OK")
+            Form.Show()
+            Search(Form, "zed")
+            ' A debug log that cannot be written makes AddMembers throw.
+            Log.AppDataPath = DirectoryFile
+            Log.DebugEnabled = True
+            Try
+                Form.OKBtn.PerformClick()
+                Pump(Function() Form.StatusLbl.Text = "Error encountered")
+            Finally
+                Log.DebugEnabled = False
+                Log.AppDataPath = OldPath
+            End Try
+            Assert.True(Form.OKBtn.Enabled)
+            Assert.True(Form.AddBtn.Enabled)
+            Assert.False(Form.ProgBar.Visible)
+        End Using
+    End Sub
+
 End Class
