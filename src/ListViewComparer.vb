@@ -60,7 +60,7 @@ Class ListViewComparer
             ' "10" here, while as text "10" would come first. A mix such as "10" and "abc" falls
             ' through to a string comparison.
             If (IsNumeric(string_x) And IsNumeric(string_y)) Then
-                Return Val(string_x).CompareTo(Val(string_y))
+                Return CDbl(string_x).CompareTo(CDbl(string_y))
             ElseIf IsDate(string_x) And IsDate(string_y)
                 Return DateTime.Parse(string_x).CompareTo(DateTime.Parse(string_y))
             Else
@@ -68,7 +68,7 @@ Class ListViewComparer
             End If
         Else
             If (IsNumeric(string_x) And IsNumeric(string_y)) Then
-                Return Val(string_y).CompareTo(Val(string_x))
+                Return CDbl(string_y).CompareTo(CDbl(string_x))
             ElseIf IsDate(string_x) And IsDate(string_y)
                 Return DateTime.Parse(string_y).CompareTo(DateTime.Parse(string_x))
             Else

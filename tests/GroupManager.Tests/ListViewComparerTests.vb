@@ -10,6 +10,8 @@ Public Class ListViewComparerTests
 
         ' As text, "10" comes before "9"; by value it comes after.
         Assert.True(Comparer.Compare(Row("9"), Row("10")) < 0)
+        ' With a thousands separator, 1,000 is still a thousand.
+        Assert.True(Comparer.Compare(Row("9"), Row("1" & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator & "000")) < 0)
         ' A row without the column sorts as empty text.
         Assert.True(Comparer.Compare(Row("a"), New ListViewItem("only name")) > 0)
     End Sub
