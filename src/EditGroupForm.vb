@@ -146,6 +146,9 @@ Public Class EditGroupForm
                         StatusLbl.Text = "Member enumeration complete"
                     End If
 
+                    ' Cleared here too: a reload started while another load ran gets both lists
+                    ' after the clear in StartLoadMembers.
+                    MembersDGV.Rows.Clear()
                     For Each Member As ManagedGroupMember In MemberList
                         ' AllowUserToAddRows is False, so there is no placeholder row. RowCount -
                         ' 1 is always the row just added, and sorting waits until the loop ends.
