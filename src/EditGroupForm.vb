@@ -296,7 +296,7 @@ Public Class EditGroupForm
 
                     Using FileWriter As New System.IO.StreamWriter(SaveCSVDialog.FileName, True)
                         Log.WriteDebugEntry("Writing CSV headers")
-                        FileWriter.WriteLine("""Name"",""Display Name"",""Disabled"",""Description"",")
+                        FileWriter.WriteLine("""Name"",""Display Name"",""Disabled"",""Description""")
 
                         For _i = 0 To MembersDGV.RowCount - 1
                             MemberName = MembersDGV.Rows(_i).Cells("NameCol").Value

@@ -62,7 +62,7 @@ Public Class EditGroupFormTests
                   Answers As Timer = AnswerDialogs(Form, "Save", "OK")
                 Form.ExportBtn.PerformClick()
             End Using
-            Assert.Equal({"""Name"",""Display Name"",""Disabled"",""Description"",", """Alice Adams"",""Alice Adams"",""No"","" """},
+            Assert.Equal({"""Name"",""Display Name"",""Disabled"",""Description""", """Alice Adams"",""Alice Adams"",""No"","" """},
                          File.ReadAllLines(Directory.GetFiles(Folder).Single()))
         Finally
             Environment.CurrentDirectory = OldFolder
