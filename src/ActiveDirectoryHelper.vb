@@ -212,7 +212,8 @@ Class ActiveDirectoryHelper
             Dim PrimaryGroupId As Integer = CInt(Account.Properties("primaryGroupID")(0))
 
             ' Now get group for this id
-            Using DomainDE As DirectoryEntry = System.DirectoryServices.ActiveDirectory.Domain.GetCurrentDomain().GetDirectoryEntry()
+            Using CurrentDomain As System.DirectoryServices.ActiveDirectory.Domain = System.DirectoryServices.ActiveDirectory.Domain.GetCurrentDomain(), _
+                DomainDE As DirectoryEntry = CurrentDomain.GetDirectoryEntry()
 
                 Using DirectorySearcher As DirectorySearcher = New DirectorySearcher(DomainDE)
 

@@ -225,7 +225,7 @@ Class ManagedGroup
     Private Function GetGroupPrimaryMembers(ByVal GroupRID As Integer) As List(Of ManagedGroupMember)
         Dim newGroupMembers As New List(Of ManagedGroupMember)
         Log.WriteDebugEntry("Configuring DirectorySearcher to search for users using this group as primary group...")
-        Using CurrentDomainRootDE As DirectoryEntry = Domain.GetCurrentDomain.GetDirectoryEntry
+        Using CurrentDomain As Domain = Domain.GetCurrentDomain, CurrentDomainRootDE As DirectoryEntry = CurrentDomain.GetDirectoryEntry
             Using ds As New DirectorySearcher(CurrentDomainRootDE)
                 ds.Filter = "(&(sAMAccountType=805306368)(primaryGroupID=" & GroupRID & "))" 'Get user objects whose primary group is the current group
                 ' A non-zero PageSize turns on paged results, so groups with more users than the

@@ -56,8 +56,8 @@ Friend Class Manager
             Log.WriteDebugEntry("Getting current domain...")
             ' Domain.GetCurrentDomain resolves the domain of the current user context, so both
             ' searches below run against that domain only.
-            Using domainDirectoryEntry As DirectoryEntry = _
-                System.DirectoryServices.ActiveDirectory.Domain.GetCurrentDomain.GetDirectoryEntry
+            Using currentDomain As System.DirectoryServices.ActiveDirectory.Domain = System.DirectoryServices.ActiveDirectory.Domain.GetCurrentDomain, _
+                domainDirectoryEntry As DirectoryEntry = currentDomain.GetDirectoryEntry
 
                 Log.WriteDebugEntry("Configuring DirectorySearcher...")
                 Using adSearcher As New DirectorySearcher(domainDirectoryEntry)

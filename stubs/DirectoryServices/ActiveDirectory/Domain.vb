@@ -2,6 +2,7 @@
 Namespace System.DirectoryServices.ActiveDirectory
 
     Public Class Domain
+        Implements IDisposable
 
         Public Shared Function GetCurrentDomain() As Domain
             Return New Domain()
@@ -10,6 +11,9 @@ Namespace System.DirectoryServices.ActiveDirectory
         Public Function GetDirectoryEntry() As DirectoryEntry
             Return New DirectoryEntry()
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
 
     End Class
 
