@@ -115,13 +115,13 @@ Class ActiveDirectoryHelper
 
             ADE.AuthenticationType = AuthenticationTypes.Secure
 
-            Using direcSearche As DirectorySearcher = New DirectorySearcher(ADE)
+            Using adSearcher As DirectorySearcher = New DirectorySearcher(ADE)
 
                 ' Escaping keeps characters such as * or ( in the user name from changing the
                 ' filter.
-                direcSearche.Filter = "(sAMAccountName=" + ReplaceLdapQuerySpecialChars(Environment.UserName) + ")"
+                adSearcher.Filter = "(sAMAccountName=" + ReplaceLdapQuerySpecialChars(Environment.UserName) + ")"
 
-                Dim Result As SearchResult = direcSearche.FindOne()
+                Dim Result As SearchResult = adSearcher.FindOne()
 
                 If Result Is Nothing Then Throw New ApplicationException("Could not find user " + Environment.UserName + " in domain")
 
