@@ -57,7 +57,7 @@ Class ActiveDirectoryHelper
 
             Log.WriteDebugEntry("Group SID = " + GroupSid)
 
-            Dim GroupSidSplit() As String = GroupSid.Split(New [Char]() {"-"c})
+            Dim GroupSidSplit() As String = GroupSid.Split(New Char() {"-"c})
 
             ' With fewer than two parts there is no separate RID part to read.
             If GroupSidSplit.Length() < 2 Then Throw New ApplicationException("Group SID was not in expected format")

@@ -64,7 +64,7 @@ Class ListViewComparer
             ElseIf IsDate(string_x) And IsDate(string_y)
                 Return DateTime.Parse(string_x).CompareTo(DateTime.Parse(string_y))
             Else
-                Return [String].Compare(string_x, string_y)
+                Return String.Compare(string_x, string_y)
             End If
         Else
             If (IsNumeric(string_x) And IsNumeric(string_y)) Then
@@ -72,7 +72,7 @@ Class ListViewComparer
             ElseIf IsDate(string_x) And IsDate(string_y)
                 Return DateTime.Parse(string_y).CompareTo(DateTime.Parse(string_x))
             Else
-                Return [String].Compare(string_y, string_x)
+                Return String.Compare(string_y, string_x)
             End If
         End If
     End Function
