@@ -87,7 +87,6 @@ Class ManagedGroup
     ''' errors and not counted.
     ''' </summary>
     Public Function AddMembers(ByVal NewMembers As List(Of ManagedGroupMember)) As Integer
-        Dim TotalMembersAdded As Integer
         _Cancelled = False
         Dim MemberCount As Integer = 0
         Log.WriteDebugEntry("Binding to group " & DistinguishedName.Replace("/", "\/"))
@@ -121,9 +120,8 @@ Class ManagedGroup
                     RaiseEvent ProgressUpdated("Error adding " & currentMember.Name & " to group " & Name & " : " & ex.Message, True)
                 End Try
             Next
-            TotalMembersAdded = MemberCount
         End Using
-        Return TotalMembersAdded
+        Return MemberCount
     End Function
     ''' <summary>
     ''' Returns Nothing only when binding to the group or reading its members fails. Otherwise
