@@ -10,7 +10,7 @@ Public Class EditGroupForm
         End Get
     End Property
 
-    Private Sub CancelBtn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CloseBtn.Click
+    Private Sub CloseBtn_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CloseBtn.Click
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
     End Sub
 
