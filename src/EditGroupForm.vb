@@ -271,11 +271,11 @@ Public Class EditGroupForm
     End Sub
 
     Private Sub ExportBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportBtn.Click
-        Dim MemberCommentString As String
+        Dim MemberDescriptionString As String
         Dim MemberDisabledString As String
         Dim MemberDisplayName As String
 
-        Dim _i As Integer
+        Dim RowIndex As Integer
         Dim MemberName As String
 
         Log.WriteDebugEntry("Exporting members from group " & Group.DistinguishedName)
@@ -298,29 +298,29 @@ Public Class EditGroupForm
                         Log.WriteDebugEntry("Writing CSV headers")
                         FileWriter.WriteLine("""Name"",""Display Name"",""Disabled"",""Description""")
 
-                        For _i = 0 To MembersDGV.RowCount - 1
-                            MemberName = MembersDGV.Rows(_i).Cells("NameCol").Value
+                        For RowIndex = 0 To MembersDGV.RowCount - 1
+                            MemberName = MembersDGV.Rows(RowIndex).Cells("NameCol").Value
                             ' Empty or missing cell values become a single space, so every field
                             ' is written as a quoted value.
                             If String.IsNullOrEmpty(MemberName) Then MemberName = " "
 
                             Log.WriteDebugEntry("Writing details for " & MemberName & " to CSV file")
 
-                            MemberDisplayName = MembersDGV.Rows(_i).Cells("DisplayNameCol").Value
+                            MemberDisplayName = MembersDGV.Rows(RowIndex).Cells("DisplayNameCol").Value
                             If String.IsNullOrEmpty(MemberDisplayName) Then MemberDisplayName = " "
 
-                            MemberDisabledString = MembersDGV.Rows(_i).Cells("DisabledCol").Value
+                            MemberDisabledString = MembersDGV.Rows(RowIndex).Cells("DisabledCol").Value
                             If String.IsNullOrEmpty(MemberDisabledString) Then MemberDisabledString = " "
 
-                            MemberCommentString = MembersDGV.Rows(_i).Cells("DescriptionCol").Value
-                            If String.IsNullOrEmpty(MemberCommentString) Then MemberCommentString = " "
+                            MemberDescriptionString = MembersDGV.Rows(RowIndex).Cells("DescriptionCol").Value
+                            If String.IsNullOrEmpty(MemberDescriptionString) Then MemberDescriptionString = " "
 
                             ' Embedded quotes are doubled as CSV requires, e.g. Bob "B" is written
                             ' as "Bob ""B""".
                             FileWriter.WriteLine("""" & MemberName.Replace("""", """""") & """," & _
                                                   """" & MemberDisplayName.Replace("""", """""") & """," & _
                                                   """" & MemberDisabledString.Replace("""", """""") & """," & _
-                                                  """" & MemberCommentString.Replace("""", """""") & """")
+                                                  """" & MemberDescriptionString.Replace("""", """""") & """")
                         Next
                     End Using
                     Log.WriteDebugEntry("Finished writing to CSV file")
